@@ -1,0 +1,247 @@
+Imports System.Runtime.InteropServices
+Imports System.Management
+Imports System.Threading
+Imports System.Runtime.CompilerServices
+Imports System.Web.Services.Protocols
+Imports System.Web.Services
+Imports System.Threading.Thread
+Imports System.IO
+Imports System.Web
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+#Region "GetCore Demo"
+
+    Enum InfoTypes
+        OperatingSystemName
+        ProcessorName
+        AmountOfMemory
+        VideocardName
+        VideocardMem
+    End Enum
+
+#End Region 'GetCore Demo
+
+#Region "Button3"
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        Process.Start("http://www.computerforum.com/212578-official-smiles-benchmark-2-0-ranking-thread-new-version-p.html")
+
+    End Sub
+
+#End Region 'Button3
+
+#Region "Button4"
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim MyFile As String
+        MyFile = "Smiles_App_Result.txt"
+        ' The file is created in the current working directory and replaced on every save.
+        System.IO.File.WriteAllText(MyFile, TextBox6.Text)
+    End Sub
+#End Region 'Button4
+
+#Region "Button5"
+
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+
+        ' Mask 1 limits the process to the first logical processor, so both timings run on one
+        ' core. The mask is widened again at the end of this handler.
+        Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(1)
+        Label10.Hide()
+        Label6.Hide()
+        Label5.Hide()
+        TextBox3.Hide()
+        TextBox4.Hide()
+        Label27.Show()
+        Label37.Show()
+        Label38.Show()
+        TextBox7.Show()
+        TextBox11.Show()
+        Label16.Show()
+        Label16.Text = "Benchmarking in progress."
+        ' The dialog is modal, so the clock starts only after OK is pressed and the time spent
+        ' reading it is not counted.
+        MessageBox.Show("Benchmarking will begin once you press OK. Please note that it may take several minutes to complete the benchmark depending on the speed of your CPU. The application may become unresponsive for a period of time during benchmarking; please leave the benchmark running.", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Dim time_start, time_end As Date
+        Dim Value1, Value2, Value3, Value4, Value5, Value6, NumberInMemory, SmilesBench As Long
+        Dim DoubleOps As Double
+        Dim DoubleValue As Double
+        time_start = Now
+        ' These loops run on the UI thread, so the window stops responding until they finish. All
+        ' loop bounds stay within the Integer range of about ±2.1 billion.
+        For b = 1 To 1000000000
+            Dim x As Integer
+            x = x + 0.1
+            x = x - 0.1
+        Next
+        For a = -1000000000 To 1000000000
+            Dim x As Integer
+            x = x + 1
+            x = x - 1
+        Next
+        For a = -1000000000 To 1000000000
+            Dim x As Integer
+            x = x + 1
+            x = x - 1
+        Next
+        time_end = Now
+        ' Date ticks are 100 ns, so dividing by 10,000,000 gives seconds. For example, 25,000,000
+        ' ticks shows as 2.5.
+        Value1 = time_end.Ticks - time_start.Ticks
+        TextBox7.Text = Value1 / 10000000
+        ' Repainting here makes the first time visible while the second set of loops still blocks
+        ' the UI thread.
+        TextBox7.Parent.Refresh()
+        time_start = Now
+        ' The counter is a Double. Whole numbers up to 1e9 are exact in a Double, so the loop runs
+        ' exactly 1e9 times.
+        For DoubleOps = 1 To 1000000000
+            Dim x As Integer
+            x = DoubleValue + 12.568
+            x = DoubleValue - 12.568
+        Next
+        For DoubleOps = 1 To 1000000000
+            Dim x As Integer
+            x = DoubleValue + 1
+            x = DoubleValue - 1
+        Next
+        time_end = Now
+        Value2 = time_end.Ticks - time_start.Ticks
+        TextBox11.Text = Value2 / 10000000
+        TextBox11.Parent.Refresh()
+        Value3 = (Value1 + Value2) / 2
+        Value4 = Value1
+        Value5 = Value2
+        ' Each term is 1e11 divided by a time in ticks. For example, 20,000,000 and 50,000,000
+        ' ticks give 5000 + 2000 = 7000. A zero time gives Infinity, and storing that in a Long
+        ' throws an OverflowException.
+        SmilesBench = (100000000000 / Value4 + 100000000000 / Value5)
+        ' The displayed score is five times the sum, for example 7000 × 5 = 35000.
+        TextBox8.Text = SmilesBench + SmilesBench + SmilesBench + SmilesBench + SmilesBench
+        Label16.Text = "Benchmark 2 complete."
+        Button5.Hide()
+        ' TextBox6 must hold a number. Empty or non-numeric text throws an InvalidCastException
+        ' when converted to Long.
+        Value6 = TextBox6.Text
+        NumberInMemory = TextBox8.Text
+        ' The total is the earlier result plus this run's score.
+        TextBox13.Text = Value6 + NumberInMemory
+        Button3.Show()
+        Label8.Hide()
+        TextBox5.Text = TextBox6.Text()
+        TextBox9.Text = TextBox8.Text()
+        MessageBox.Show("Benchmark 2 completed!", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ' For N processors the mask is 2^N − 1, which sets the low N bits. For example, 4 gives
+        ' 15, binary 1111. With more than 16 processors no branch matches, and the process stays
+        ' on the first core.
+        If Environment.ProcessorCount = 1 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(1)
+        End If
+        If Environment.ProcessorCount = 2 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(3)
+        End If
+        If Environment.ProcessorCount = 3 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(7)
+        End If
+        If Environment.ProcessorCount = 4 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(15)
+        End If
+        If Environment.ProcessorCount = 5 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(31)
+        End If
+        If Environment.ProcessorCount = 6 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(63)
+        End If
+        If Environment.ProcessorCount = 7 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(127)
+        End If
+        If Environment.ProcessorCount = 8 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(255)
+        End If
+        If Environment.ProcessorCount = 9 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(511)
+        End If
+        If Environment.ProcessorCount = 10 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(1023)
+        End If
+        If Environment.ProcessorCount = 11 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(2047)
+        End If
+        If Environment.ProcessorCount = 12 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(4095)
+        End If
+        If Environment.ProcessorCount = 13 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(8191)
+        End If
+        If Environment.ProcessorCount = 14 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(16383)
+        End If
+        If Environment.ProcessorCount = 15 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(32767)
+        End If
+        If Environment.ProcessorCount = 16 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(65535)
+        End If
+
+    End Sub
+
+#End Region 'Button 5
+
+#Region "SystemInformation"
+
+    Private Sub SystemInformationToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SystemInformationToolStripMenuItem1.Click
+        Form3.Show()
+    End Sub
+
+#End Region 'SystemInformation
+
+#Region "Hide and Show Forms"
+
+    ''' <summary>
+    ''' This shows the multithreaded fields and hides the single-threaded ones. The single-threaded
+    ''' handler and Button5 do the reverse.
+    ''' </summary>
+    Private Sub MultithreadedBenchmarkToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MultithreadedBenchmarkToolStripMenuItem1.Click
+        Label10.Show()
+        Label6.Show()
+        Label5.Show()
+        TextBox3.Show()
+        TextBox4.Show()
+        Label27.Hide()
+        Label37.Hide()
+        Label38.Hide()
+        TextBox7.Hide()
+        TextBox11.Hide()
+    End Sub
+
+    Private Sub SinglethreadedBenchmarkToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SinglethreadedBenchmarkToolStripMenuItem1.Click
+
+        Label10.Hide()
+        Label6.Hide()
+        Label5.Hide()
+        TextBox3.Hide()
+        TextBox4.Hide()
+        Label27.Show()
+        Label37.Show()
+        Label38.Show()
+        TextBox7.Show()
+        TextBox11.Show()
+    End Sub
+
+    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+
+        Form2.Show()
+
+    End Sub
+
+    Private Sub AboutUsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutUsToolStripMenuItem1.Click
+
+        Form4.Show()
+
+    End Sub
+
+#End Region 'Hide and Show Forms
+
+End Class
