@@ -10,18 +10,6 @@ Imports System.Web
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "GetCore Demo"
-
-    Enum InfoTypes
-        OperatingSystemName
-        ProcessorName
-        AmountOfMemory
-        VideocardName
-        VideocardMem
-    End Enum
-
-#End Region 'GetCore Demo
-
 #Region "Button3"
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

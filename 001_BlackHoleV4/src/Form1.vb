@@ -47,6 +47,7 @@ Partial Public Class Form1
     Friend WithEvents MultithreadedBenchmarkToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SinglethreadedBenchmarkToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutUsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public cpu, ram As Integer
 
 #Region "Functions"
 #Region "Get HW"

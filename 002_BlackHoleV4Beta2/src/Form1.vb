@@ -58,6 +58,7 @@ Partial Public Class Form1
     Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents ThreadedBenchmarkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public cpu, ram As Integer
 
     ''' <summary>
     ''' Returns Nothing when InfoType matches none of the five branches, and also from the processor
@@ -413,6 +414,189 @@ Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventAr
             sdz = sdz - 0.1
             Ctr += 1
         End While
+    End Sub
+    Sub Fux4()
+        Fux1()
+    End Sub
+    Sub Fux5()
+        Fux1()
+    End Sub
+    Sub Fux6()
+        Fux1()
+    End Sub
+    Sub Fux7()
+        Fux1()
+    End Sub
+    Sub Fux8()
+        Fux1()
+    End Sub
+    Sub Fux9()
+        Fux1()
+    End Sub
+    Sub Fux10()
+        Fux1()
+    End Sub
+    Sub Fux11()
+        Fux1()
+    End Sub
+    Sub Fux12()
+        Fux1()
+    End Sub
+    Sub Fux13()
+        Fux1()
+    End Sub
+    Sub Fux14()
+        Fux1()
+    End Sub
+    Sub Fux15()
+        Fux1()
+    End Sub
+    Sub Fux16()
+        Fux1()
+    End Sub
+    Sub Fux17()
+        Fux1()
+    End Sub
+    Sub Fux18()
+        Fux1()
+    End Sub
+    Sub Fux19()
+        Fux1()
+    End Sub
+    Sub Fux20()
+        Fux1()
+    End Sub
+    Sub Fux21()
+        Fux1()
+    End Sub
+    Sub Fux22()
+        Fux1()
+    End Sub
+    Sub Fux23()
+        Fux1()
+    End Sub
+    Sub Fux24()
+        Fux1()
+    End Sub
+    Sub Fux25()
+        Fux1()
+    End Sub
+    Sub Fux26()
+        Fux1()
+    End Sub
+    Sub Fux27()
+        Fux1()
+    End Sub
+    Sub Fux28()
+        Fux1()
+    End Sub
+    Sub Fux29()
+        Fux1()
+    End Sub
+    Sub Fux30()
+        Fux1()
+    End Sub
+    Sub Fux31()
+        Fux1()
+    End Sub
+    Sub Fux32()
+        Fux1()
+    End Sub
+    Sub Fux33()
+        Fux1()
+    End Sub
+    Sub Fux34()
+        Fux1()
+    End Sub
+    Sub Fux35()
+        Fux1()
+    End Sub
+    Sub Fux36()
+        Fux1()
+    End Sub
+    Sub Fux37()
+        Fux1()
+    End Sub
+    Sub Fux38()
+        Fux1()
+    End Sub
+    Sub Fux39()
+        Fux1()
+    End Sub
+    Sub Fux40()
+        Fux1()
+    End Sub
+    Sub Fux41()
+        Fux1()
+    End Sub
+    Sub Fux42()
+        Fux1()
+    End Sub
+    Sub Fux43()
+        Fux1()
+    End Sub
+    Sub Fux44()
+        Fux1()
+    End Sub
+    Sub Fux45()
+        Fux1()
+    End Sub
+    Sub Fux46()
+        Fux1()
+    End Sub
+    Sub Fux47()
+        Fux1()
+    End Sub
+    Sub Fux48()
+        Fux1()
+    End Sub
+    Sub Fux49()
+        Fux1()
+    End Sub
+    Sub Fux50()
+        Fux1()
+    End Sub
+    Sub Fux51()
+        Fux1()
+    End Sub
+    Sub Fux52()
+        Fux1()
+    End Sub
+    Sub Fux53()
+        Fux1()
+    End Sub
+    Sub Fux54()
+        Fux1()
+    End Sub
+    Sub Fux55()
+        Fux1()
+    End Sub
+    Sub Fux56()
+        Fux1()
+    End Sub
+    Sub Fux57()
+        Fux1()
+    End Sub
+    Sub Fux58()
+        Fux1()
+    End Sub
+    Sub Fux59()
+        Fux1()
+    End Sub
+    Sub Fux60()
+        Fux1()
+    End Sub
+    Sub Fux61()
+        Fux1()
+    End Sub
+    Sub Fux62()
+        Fux1()
+    End Sub
+    Sub Fux63()
+        Fux1()
+    End Sub
+    Sub Fux64()
+        Fux1()
     End Sub
 
     

@@ -1,0 +1,48 @@
+Imports System.Diagnostics
+
+' The jobs that both programs share: About, System Information and Exit.
+Public Class BothProgramsTests
+
+    <Theory>
+    <InlineData(GetType(Black_Hole_V4.Form1))>
+    <InlineData(GetType(Black_Hole_V4_Beta2.Form1))>
+    Public Sub AboutShowsTitleAndVersionAndClosesOnOk(ByVal form1 As Type)
+        Using app As New RunningProgram(form1.Assembly)
+            app.Click(app.Part("AboutUsToolStripMenuItem1"))
+            Dim about = RunningProgram.WaitFor(Function() app.OpenForm("Form4"))
+            ' My.Application.Info describes the process's entry assembly: here, the test runner.
+            Dim entry = Reflection.Assembly.GetEntryAssembly()
+            Assert.Equal("Version " & entry.GetName().Version.ToString(), app.OnUi(Function() app.Part("Label2", about).Text))
+            Assert.Equal(entry.GetCustomAttributes(GetType(Reflection.AssemblyTitleAttribute), False).Cast(Of Reflection.AssemblyTitleAttribute)().Single().Title, app.OnUi(Function() app.Part("Label1", about).Text))
+            app.OnUi(Function() app.Part("Button1", about).PerformClick())
+            Assert.True(app.OnUi(Function() about.IsDisposed))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(GetType(Black_Hole_V4.Form1))>
+    <InlineData(GetType(Black_Hole_V4_Beta2.Form1))>
+    Public Sub ExitEndsTheProgram(ByVal form1 As Type)
+        ' Windows of the forms that earlier tests closed in this process may linger on the display.
+        Dim earlier = Xdotool("search --onlyvisible --name ^Exit$").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+        Using program = Process.Start("mono", """" & form1.Assembly.Location & """")
+            Try
+                Dim exitButton = RunningProgram.WaitFor(Function() Xdotool("search --onlyvisible --name ^Exit$").Split(ControlChars.Lf).FirstOrDefault(Function(w) w <> "" AndAlso Not earlier.Contains(w)))
+                Xdotool("mousemove --window " & exitButton & " 10 10 click 1")
+                Assert.True(program.WaitForExit(30000), "still running")
+                Assert.Equal(0, program.ExitCode)
+            Finally
+                If Not program.HasExited Then program.Kill()
+            End Try
+        End Using
+    End Sub
+
+    Private Shared Function Xdotool(ByVal arguments As String) As String
+        Dim info As New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using tool = Process.Start(info)
+            Assert.True(tool.WaitForExit(30000), "xdotool " & arguments)
+            Return tool.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
+End Class
