@@ -22,6 +22,23 @@ Public Class BothProgramsTests
     <Theory>
     <InlineData(GetType(Black_Hole_V4.Form1))>
     <InlineData(GetType(Black_Hole_V4_Beta2.Form1))>
+    Public Sub SystemInformationShowsThisMachine(ByVal form1 As Type)
+        Dim cpuinfo = IO.File.ReadAllLines("/proc/cpuinfo").First(Function(l) l.StartsWith("model name"))
+        Dim memTotalKb = CDbl(IO.File.ReadAllLines("/proc/meminfo").First(Function(l) l.StartsWith("MemTotal:")).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(1))
+        Using app As New RunningProgram(form1.Assembly)
+            app.Click(app.Part("SystemInformationToolStripMenuItem1"))
+            Dim info = RunningProgram.WaitFor(Function() app.OpenForm("Form3"))
+            Dim shown = app.OnUi(Function() Enumerable.Range(1, 7).Select(Function(i) CStr(app.Part("Label" & i, info).Text)).ToArray())
+            Assert.Equal("Operating system: " & New Microsoft.VisualBasic.Devices.ComputerInfo().OSFullName, shown(0))
+            Assert.Equal("Processor: " & cpuinfo.Substring(cpuinfo.IndexOf(":"c) + 1).Trim(), shown(1))
+            Assert.Equal("Memory: " & Math.Round(memTotalKb / 1024, 2) & " MB", shown(2))
+            Assert.Matches("^CPU load: \d+ %$", shown(5))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(GetType(Black_Hole_V4.Form1))>
+    <InlineData(GetType(Black_Hole_V4_Beta2.Form1))>
     Public Sub ExitEndsTheProgram(ByVal form1 As Type)
         ' Windows of the forms that earlier tests closed in this process may linger on the display.
         Dim earlier = Xdotool("search --onlyvisible --name ^Exit$").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
