@@ -32,4 +32,28 @@ Public Class Beta2Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub BenchmarksOneTwoAndThreeScoreByTheirTimes()
+        Using app = Start()
+            Assert.Equal("Benchmark 1 completed!", app.RunBenchmark("Button2"))
+            Dim t = {"TextBox3", "TextBox2", "TextBox4"}.Select(AddressOf app.Ticks).ToArray()
+            Assert.All(t, Sub(ticks) Assert.True(ticks > 0))
+            Assert.Equal(CLng(1.0E+11 / t(2) + 5.0E+10 / t(0) + 5.0E+10 / t(1)) * Environment.ProcessorCount, CLng(app.Text("TextBox6")))
+            Assert.True(app.Visible("Button4"))
+
+            Assert.Equal("Benchmark 2 completed!", app.RunBenchmark("Button4"))
+            t = {"TextBox12", "TextBox10"}.Select(AddressOf app.Ticks).ToArray()
+            Assert.All(t, Sub(ticks) Assert.True(ticks > 0))
+            Assert.Equal(CLng(1.0E+11 / t(1) + 1.0E+11 / t(0)) * Math.Min(Environment.ProcessorCount, 4), CLng(app.Text("TextBox14")))
+            Assert.True(app.Visible("Button5"))
+            Assert.False(app.Visible("Button4"))
+
+            Assert.Equal("Benchmark 3 completed!", app.RunBenchmark("Button5"))
+            t = {"TextBox7", "TextBox1", "TextBox11"}.Select(AddressOf app.Ticks).ToArray()
+            Assert.All(t, Sub(ticks) Assert.True(ticks > 0))
+            Assert.Equal(CLng(5.5E+10 / t(0) + 1.0E+11 / t(2) + 4.5E+10 / t(1)) * 4, CLng(app.Text("TextBox8")))
+            Assert.Equal(CLng(app.Text("TextBox6")) + CLng(app.Text("TextBox8")) + CLng(app.Text("TextBox14")), CLng(app.Text("TextBox13")))
+        End Using
+    End Sub
+
 End Class

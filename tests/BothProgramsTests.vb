@@ -14,7 +14,7 @@ Public Class BothProgramsTests
             Dim entry = Reflection.Assembly.GetEntryAssembly()
             Assert.Equal("Version " & entry.GetName().Version.ToString(), app.OnUi(Function() app.Part("Label2", about).Text))
             Assert.Equal(entry.GetCustomAttributes(GetType(Reflection.AssemblyTitleAttribute), False).Cast(Of Reflection.AssemblyTitleAttribute)().Single().Title, app.OnUi(Function() app.Part("Label1", about).Text))
-            app.OnUi(Function() app.Part("Button1", about).PerformClick())
+            app.OnUi(Sub() app.Part("Button1", about).PerformClick())
             Assert.True(app.OnUi(Function() about.IsDisposed))
         End Using
     End Sub

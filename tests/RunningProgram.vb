@@ -42,18 +42,38 @@ Public Class RunningProgram
         Return CType(MainForm.Invoke(work), T)
     End Function
 
+    Public Sub OnUi(ByVal work As Action)
+        MainForm.Invoke(work)
+    End Sub
+
     Public Sub Click(ByVal item As Object)
         MainForm.BeginInvoke(New Action(Sub() item.PerformClick()))
     End Sub
 
+    Private ReadOnly answered As New HashSet(Of Form)
+
     ' Presses OK on the next message box the program shows and returns its text.
     Public Function AnswerMessageBox(Optional ByVal seconds As Integer = 600) As String
-        Dim box = WaitFor(Function() OpenForm("MessageBoxForm"), seconds)
+        Dim box = WaitFor(Function() OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso Not answered.Contains(f))), seconds)
+        answered.Add(box)
         Return OnUi(Function()
                         box.DialogResult = DialogResult.OK
                         ' Mono's message box paints its text itself and keeps it in this field.
                         Return CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
                     End Function)
+    End Function
+
+    ' Runs a benchmark from its button as a user does, pressing OK on the message box that opens
+    ' it and on the one that closes it; returns the closing one's text.
+    Public Function RunBenchmark(ByVal button As String) As String
+        Click(Part(button))
+        AnswerMessageBox()
+        Return AnswerMessageBox()
+    End Function
+
+    ' A time the program shows in seconds, back in the 100 ns ticks it was measured in.
+    Public Function Ticks(ByVal name As String) As Long
+        Return CLng(Math.Round(CDbl(Text(name)) * 10000000))
     End Function
 
     Public Shared Function WaitFor(Of T)(ByVal probe As Func(Of T), Optional ByVal seconds As Integer = 30) As T

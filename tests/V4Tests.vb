@@ -31,4 +31,25 @@ Public Class V4Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub BenchmarksOneThenTwoScoreByTheirTimes()
+        Using app = Start()
+            Assert.Equal("Benchmark 1 completed!", app.RunBenchmark("Button2"))
+            Dim first = app.Ticks("TextBox3"), second = app.Ticks("TextBox4")
+            Assert.True(first > 0 AndAlso second > 0)
+            Dim busyThreads = Math.Min(Environment.ProcessorCount, 6)
+            Assert.Equal(CLng(1.0E+11 / second + 1.0E+11 / first) * busyThreads, CLng(app.Text("TextBox6")))
+            Assert.Equal(app.Text("TextBox6"), app.Text("TextBox5"))
+            Assert.False(app.Visible("Button2"))
+
+            Assert.Equal("Benchmark 2 completed!", app.RunBenchmark("Button5"))
+            first = app.Ticks("TextBox7") : second = app.Ticks("TextBox11")
+            Assert.True(first > 0 AndAlso second > 0)
+            Assert.Equal(CLng(1.0E+11 / first + 1.0E+11 / second) * 5, CLng(app.Text("TextBox8")))
+            Assert.Equal(CLng(app.Text("TextBox6")) + CLng(app.Text("TextBox8")), CLng(app.Text("TextBox13")))
+            Assert.True(app.Visible("Button3"))
+            Assert.False(app.Visible("Button5"))
+        End Using
+    End Sub
+
 End Class

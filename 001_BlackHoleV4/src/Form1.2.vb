@@ -10,6 +10,49 @@ Imports System.Web
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+#Region "Button2"
+
+    ''' <summary>
+    ''' Benchmark 1, multithreaded: one helper thread per further logical processor (at most five)
+    ''' runs a Fux routine while the UI thread times two halves of integer loops.
+    ''' </summary>
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        MessageBox.Show("Benchmarking will begin once you press OK. Please note that it may take several minutes to complete the benchmark depending on the speed of your CPU. The application may become unresponsive for a period of time during benchmarking; please leave the benchmark running.", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Label16.Show()
+        Label16.Text = "Benchmarking in progress."
+        Dim helpers As New List(Of Thread)
+        For Each work As ThreadStart In New ThreadStart() {AddressOf Fux1, AddressOf Fux2, AddressOf Fux3, AddressOf Fux4, AddressOf Fux5}.Take(Environment.ProcessorCount - 1)
+            helpers.Add(New Thread(work))
+            helpers.Last.Start()
+        Next
+        Dim d As Integer
+        Dim halves(1) As Long
+        Dim shownIn() As TextBox = {TextBox3, TextBox4}
+        For half = 0 To 1
+            Dim start As Date = Now
+            For block = 1 To 16
+                For i = -1000000000 To 1000000000
+                    d = d + 1
+                    d = d - 1
+                Next
+            Next
+            halves(half) = Now.Ticks - start.Ticks
+            shownIn(half).Text = halves(half) / 10000000
+            shownIn(half).Parent.Refresh()
+        Next
+        For Each helper In helpers
+            helper.Abort()
+        Next
+        Dim score As Long = (100000000000 / halves(1)) + (100000000000 / halves(0))
+        TextBox6.Text = score * (helpers.Count + 1)
+        TextBox5.Text = TextBox6.Text
+        Label16.Text = "Benchmark 1 complete."
+        Button2.Hide()
+        MessageBox.Show("Benchmark 1 completed!", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+#End Region 'Button2
+
 #Region "Button3"
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
