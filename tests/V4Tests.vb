@@ -52,4 +52,38 @@ Public Class V4Tests
         End Using
     End Sub
 
+    ' Needs the scoreboard stand-in running on the port of the program's setting (tests/run.sh starts it).
+    <Fact>
+    Public Sub UploadRanksSubmissionsByTotalAndRefusesAnEmptyName()
+        Dim run = Guid.NewGuid().ToString("N")
+        Using app = Start()
+            Dim ranking As String() = Nothing
+            For Each submission In {New With {.User = "low" & run, .Multi = 100, .Single = 200}, New With {.User = "high" & run, .Multi = 300, .Single = 400}}
+                ' The scores as the two benchmarks leave them, with Button3 shown.
+                app.OnUi(Sub()
+                             app.Part("TextBox6").Text = submission.Multi
+                             app.Part("TextBox8").Text = submission.Single
+                             app.Part("TextBox13").Text = submission.Multi + submission.Single
+                             app.Part("Button3").Show()
+                             app.Part("Button3").PerformClick()
+                         End Sub)
+                Dim upload = RunningProgram.WaitFor(Function() app.OpenForm("Form2"))
+                app.OnUi(Sub() app.Part("TextBox1", upload).Text = submission.User)
+                app.OnUi(Sub() app.Part("Button1", upload).PerformClick())
+                Assert.Matches("^Rank \d+ of \d+$", app.OnUi(Function() CStr(app.Part("Label2", upload).Text)))
+                ranking = app.OnUi(Function() CType(app.Part("TextBox2", upload).Lines, String()))
+            Next
+            Dim high = Array.FindIndex(ranking, Function(line) line.StartsWith("high" & run & " | "))
+            Dim low = Array.FindIndex(ranking, Function(line) line.StartsWith("low" & run & " | "))
+            Assert.True(high >= 0 AndAlso low > high, String.Join(vbLf, ranking))
+            Assert.EndsWith(" | total 300 | multi 100 | single 200 | " & New Microsoft.VisualBasic.Devices.ComputerInfo().OSFullName, ranking(low))
+
+            Dim form2 = app.OpenForm("Form2")
+            app.OnUi(Sub() app.Part("TextBox1", form2).Text = "")
+            app.Click(app.Part("Button1", form2))
+            Assert.Contains("user name", app.AnswerMessageBox(30))
+            Assert.False(app.OnUi(Function() form2.IsDisposed))
+        End Using
+    End Sub
+
 End Class

@@ -1,6 +1,6 @@
 ' Stand-in for WMI (System.Management), a Windows service that Mono does not implement. It holds
 ' only the members the programs call, and answers their queries from this machine's /proc and
-' /sys: Win32_Processor from /proc/cpuinfo, Win32_VideoController from /sys/class/drm/cardN.
+' /sys: Win32_Processor from /proc/cpuinfo (and cpufreq), Win32_VideoController from /sys/class/drm/cardN.
 Namespace System.Management
 
     Public Class ManagementObjectSearcher
@@ -36,10 +36,19 @@ Namespace System.Management
                 fields.TryGetValue("physical id", package)
                 If packages.Add(If(package, "")) Then
                     rows.Add(New ManagementObject(New Dictionary(Of String, Object) From {
-                        {"Name", If(fields.ContainsKey("model name"), fields("model name"), "")}}))
+                        {"Name", If(fields.ContainsKey("model name"), fields("model name"), "")},
+                        {"MaxClockSpeed", MaxClockSpeed(fields)}}))
                 End If
             Next
             Return rows
+        End Function
+
+        ' In MHz: the package's first processor's "cpu MHz", else its cpufreq maximum, else 0.
+        Private Shared Function MaxClockSpeed(ByVal fields As Dictionary(Of String, String)) As Integer
+            If fields.ContainsKey("cpu MHz") Then Return CInt(Val(fields("cpu MHz")))
+            Dim cpufreq = "/sys/devices/system/cpu/cpu" & fields("processor") & "/cpufreq/cpuinfo_max_freq"
+            If File.Exists(cpufreq) Then Return CInt(File.ReadAllText(cpufreq).Trim()) \ 1000
+            Return 0
         End Function
 
         ' One row per /sys/class/drm/cardN directory (N digits only): the name of its device's
