@@ -5,19 +5,6 @@ Public Class Beta2Tests
     End Function
 
     <Fact>
-    Public Sub StartShowsBenchmarkOneAndHidesTheRest()
-        Using app = Start()
-            For Each hidden In {"Label16", "Button4", "Button5", "TextBox6", "TextBox7", "TextBox11", "TextBox12", "TextBox10", "Label27", "Label37", "Label38"}
-                Assert.False(app.Visible(hidden), hidden)
-            Next
-            For Each shown In {"Button1", "Button2", "TextBox3", "TextBox2", "TextBox4", "Label10"}
-                Assert.True(app.Visible(shown), shown)
-            Next
-            Assert.True(app.OnUi(Function() app.Part("Timer1").Enabled AndAlso app.Part("Timer2").Enabled))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub MenuSwitchesBetweenMultiSingleAndThreadedFields()
         Dim boxes = {"TextBox3", "TextBox2", "TextBox4", "TextBox7", "TextBox1", "TextBox11", "TextBox12", "TextBox10"}
         Using app = Start()

@@ -1,7 +1,20 @@
 Imports System.Diagnostics
 
-' The jobs that both programs share: About, System Information and Exit.
+' The jobs that both programs share: the start, About, System Information and Exit.
 Public Class BothProgramsTests
+
+    <Theory>
+    <InlineData(GetType(Black_Hole_V4.Form1), New String() {"Label16", "Button3", "TextBox6", "TextBox7", "TextBox11", "Label27", "Label37", "Label38"},
+                New String() {"Button1", "Button2", "Button5", "TextBox3", "TextBox4", "Label10"})>
+    <InlineData(GetType(Black_Hole_V4_Beta2.Form1), New String() {"Label16", "Button4", "Button5", "TextBox6", "TextBox7", "TextBox11", "TextBox12", "TextBox10", "Label27", "Label37", "Label38"},
+                New String() {"Button1", "Button2", "TextBox3", "TextBox2", "TextBox4", "Label10"})>
+    Public Sub StartShowsBenchmarkOneAndHidesTheRest(ByVal form1 As Type, ByVal hidden As String(), ByVal shown As String())
+        Using app As New RunningProgram(form1.Assembly)
+            Assert.All(hidden, Sub(name) Assert.False(app.Visible(name), name))
+            Assert.All(shown, Sub(name) Assert.True(app.Visible(name), name))
+            Assert.True(app.OnUi(Function() app.Part("Timer1").Enabled AndAlso app.Part("Timer2").Enabled))
+        End Using
+    End Sub
 
     <Theory>
     <InlineData(GetType(Black_Hole_V4.Form1))>
