@@ -9,6 +9,7 @@ Public Class RunningProgram
     Implements IDisposable
 
     Private ReadOnly thread As Thread
+    Private ReadOnly answered As New HashSet(Of Form)
     Public ReadOnly MainForm As Form
 
     Public Sub New(ByVal program As Assembly)
@@ -50,8 +51,6 @@ Public Class RunningProgram
         MainForm.BeginInvoke(New Action(Sub() item.PerformClick()))
     End Sub
 
-    Private ReadOnly answered As New HashSet(Of Form)
-
     ' Presses OK on the next message box the program shows and returns its text.
     Public Function AnswerMessageBox(Optional ByVal seconds As Integer = 600) As String
         Dim box = WaitFor(Function() OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso Not answered.Contains(f))), seconds)
@@ -87,13 +86,12 @@ Public Class RunningProgram
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUi(Function()
+        OnUi(Sub()
                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot MainForm).ToList()
                      f.Close()
                  Next
                  MainForm.Close()
-                 Return True
-             End Function)
+             End Sub)
         thread.Join(30000)
     End Sub
 End Class
