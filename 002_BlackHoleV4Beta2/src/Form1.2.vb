@@ -113,7 +113,7 @@ Partial Public Class Form1
             Process.GetCurrentProcess.ProcessorAffinity = CType(1, System.IntPtr)
         End If
 
-        ' Branches up to 16 processors follow one pattern. The mask 2^N - 1 sets the low N bits,
+        ' Every branch follows one pattern. The mask 2^N - 1 sets the low N bits,
         ' which allows the process to run on processors 0 to N - 1; for example, 4 gives 15,
         ' binary 1111. N - 1 of the threads above are started, and the UI thread runs the timed
         ' loops itself, giving N threads for N processors.
@@ -298,7 +298,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 17 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(131070, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(131071, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -318,7 +318,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 18 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(262140, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(262143, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -339,7 +339,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 19 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(524280, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(524287, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -361,7 +361,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 20 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(1048560, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(1048575, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -384,7 +384,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 21 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(2097120, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(2097151, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -408,7 +408,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 22 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(4194240, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(4194303, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -433,7 +433,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 23 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(8388480, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(8388607, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -459,7 +459,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 24 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(16776960, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(16777215, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -486,7 +486,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 25 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(33553920, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(33554431, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -514,7 +514,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 26 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(67107840, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(67108863, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -543,7 +543,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 27 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(134215680, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(134217727, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -573,7 +573,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 28 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(268431360, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(268435455, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -604,7 +604,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 29 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(536862720, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(536870911, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -636,7 +636,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 30 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(1073725440, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(1073741823, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -669,7 +669,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 31 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(2147450880, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(2147483647, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -703,7 +703,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 32 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(4294901760, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(4294967295, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -738,7 +738,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 33 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(8589803520, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(8589934591, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -774,7 +774,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 34 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(17179607040, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(17179869183, System.IntPtr)
             Thread1.Start()
             Thread2.Start()
             Thread3.Start()
@@ -1143,7 +1143,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 17 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(131071, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1163,7 +1163,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 18 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(262143, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1184,7 +1184,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 19 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(524287, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1206,7 +1206,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 20 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(1048575, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1229,7 +1229,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 21 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(2097151, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1253,7 +1253,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 22 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(4194303, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1278,7 +1278,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 23 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(8388607, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1304,7 +1304,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 24 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(16777215, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1331,7 +1331,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 25 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(33554431, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1359,7 +1359,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 26 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(67108863, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1388,7 +1388,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 27 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(134217727, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1418,7 +1418,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 28 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(268435455, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1449,7 +1449,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 29 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(536870911, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1481,7 +1481,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 30 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(1073741823, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1514,7 +1514,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 31 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(2147483647, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1548,7 +1548,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 32 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(4294967295, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1584,7 +1584,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 33 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(8589934591, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1620,7 +1620,7 @@ Partial Public Class Form1
         End If
 
         If Environment.ProcessorCount = 34 Then
-            Process.GetCurrentProcess.ProcessorAffinity = CType(65535, System.IntPtr)
+            Process.GetCurrentProcess.ProcessorAffinity = CType(17179869183, System.IntPtr)
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
@@ -1656,9 +1656,12 @@ Partial Public Class Form1
             Thread33.Abort()
         End If
 
-        ' This overwrites whatever the branches above assigned, so the score multiplier is always
-        ' the logical processor count.
+        ' This overwrites whatever the branches above assigned, so the score multiplier is the
+        ' logical processor count, or 1 above 34 processors, where no worker started.
         Interval4 = Environment.ProcessorCount
+        If Environment.ProcessorCount > 34 Then
+            Interval4 = 1
+        End If
         ' Interval5 covers only the third loop, from Starttime3 to Stoptime3, in ticks.
         Interval5 = Stoptime3.Ticks - Starttime3.Ticks
         TextBox4.Text = Interval5 / 10000000.0#
@@ -1674,7 +1677,7 @@ Partial Public Class Form1
         ' rounds the Double sum. A zero interval makes a quotient infinite, and the conversion to
         ' Long then throws OverflowException.
         Dim Result4 As Long = (100000000000.0# / Interval7) + (50000000000.0# / Interval8) + (50000000000.0# / Interval9)
-        ' The per-thread score is multiplied by the processor count; for example, 2700 × 8 =
+        ' The per-thread score is multiplied by Interval4; for example, 2700 × 8 =
         ' 21600. The product is shown through implicit conversion to text.
         TextBox6.Text = (Result4 * Interval4)
         ' This runs for every processor count. With fewer than 16 processors some of these threads
