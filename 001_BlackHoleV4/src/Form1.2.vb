@@ -153,9 +153,8 @@ Partial Public Class Form1
         TextBox8.Text = SmilesBench + SmilesBench + SmilesBench + SmilesBench + SmilesBench
         Label16.Text = "Benchmark 2 complete."
         Button5.Hide()
-        ' TextBox6 must hold a number. Empty or non-numeric text throws an InvalidCastException
-        ' when converted to Long.
-        Value6 = TextBox6.Text
+        ' TextBox6 stays empty until Benchmark 1 has run; Val reads that as 0.
+        Value6 = Val(TextBox6.Text)
         NumberInMemory = TextBox8.Text
         ' The total is the earlier result plus this run's score.
         TextBox13.Text = Value6 + NumberInMemory
@@ -165,8 +164,7 @@ Partial Public Class Form1
         TextBox9.Text = TextBox8.Text()
         MessageBox.Show("Benchmark 2 completed!", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' For N processors the mask is 2^N − 1, which sets the low N bits. For example, 4 gives
-        ' 15, binary 1111. With more than 16 processors no branch matches, and the process stays
-        ' on the first core.
+        ' 15, binary 1111. Above 16 processors it is computed, and from 64 on every bit is set.
         If Environment.ProcessorCount = 1 Then
             Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(1)
         End If
@@ -214,6 +212,9 @@ Partial Public Class Form1
         End If
         If Environment.ProcessorCount = 16 Then
             Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(65535)
+        End If
+        If Environment.ProcessorCount > 16 Then
+            Process.GetCurrentProcess.ProcessorAffinity = New IntPtr(If(Environment.ProcessorCount < 64, (1L << Environment.ProcessorCount) - 1, -1L))
         End If
 
     End Sub

@@ -251,7 +251,8 @@ Partial Public Class Form1
 
         MessageBox.Show("Benchmark 3 completed!", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information) ' This is the message box that informs the user of its completion
 
-        'These blocks let the application run on all CPUs again
+        'These blocks let the application run on all CPUs again: the mask 2^N - 1, computed above
+        '16 processors, with every bit set from 64 on
         If System.Environment.ProcessorCount = 1 Then
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 1
         End If
@@ -311,6 +312,9 @@ Partial Public Class Form1
         If System.Environment.ProcessorCount = 16 Then
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 65535
 
+        End If
+        If System.Environment.ProcessorCount > 16 Then
+            System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = If(System.Environment.ProcessorCount < 64, (1L << System.Environment.ProcessorCount) - 1, -1L)
         End If
 
     End Sub
@@ -840,9 +844,11 @@ Partial Public Class Form1
         Dim MultiThreadedImudation As Int64
 
         ' The multiplier is the processor count, capped at 4 to match the most threads that are
-        ' busy at once.
+        ' busy at once. Above 34 processors no helper started, so only this thread counts.
         If System.Environment.ProcessorCount < 4 Then
             MultiThreadedImudation = System.Environment.ProcessorCount
+        ElseIf System.Environment.ProcessorCount > 34 Then
+            MultiThreadedImudation = 1
         Else
             MultiThreadedImudation = 4
         End If
