@@ -107,8 +107,9 @@ Partial Public Class Form1
         ElseIf InfoType = InfoTypes.VideocardMem Then
             Dim queryCollection As ManagementObjectCollection = searcher.Get()
             Dim mo As ManagementObject
+            ' A controller that reports no AdapterRAM gives an empty string, shown as 0 MB.
             For Each mo In queryCollection
-                VideoCardMem = mo.GetPropertyValue("AdapterRAM").ToString()
+                VideoCardMem = Convert.ToString(mo.GetPropertyValue("AdapterRAM"))
             Next
             ' AdapterRAM is also in bytes and is converted the same way, so 4,294,967,296 bytes
             ' gives "4096 MB". Only the value from the last controller in the loop above is used.

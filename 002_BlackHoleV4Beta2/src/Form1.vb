@@ -97,9 +97,10 @@ Partial Public Class Form1
             Return VCARD
         ElseIf InfoType = InfoTypes.VideocardMem Then
             ' This re-runs the video controller query instead of reusing the name loop's results,
-            ' and keeps only the last adapter's AdapterRAM.
+            ' and keeps only the last adapter's AdapterRAM. An adapter that reports none gives an
+            ' empty string, shown as 0 MB.
             For Each MYOBJECT3 In WMI.Get
-                VID = MYOBJECT3.GetPropertyValue("AdapterRAM").ToString
+                VID = Convert.ToString(MYOBJECT3.GetPropertyValue("AdapterRAM"))
             Next
             ' AdapterRAM is in bytes, so 2147483648 becomes "2048 MB". Val reads only the leading
             ' digits of the string.

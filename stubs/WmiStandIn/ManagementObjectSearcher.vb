@@ -52,7 +52,7 @@ Namespace System.Management
         End Function
 
         ' One row per /sys/class/drm/cardN directory (N digits only): the name of its device's
-        ' driver, and its video memory where the driver reports it, else 0.
+        ' driver, and its video memory where the driver reports it, else Nothing, as WMI leaves it.
         Private Shared Function VideoControllers() As List(Of ManagementObject)
             Dim rows As New List(Of ManagementObject)
             If Not Directory.Exists("/sys/class/drm") Then Return rows
@@ -67,7 +67,7 @@ Namespace System.Management
                 Dim vram = Path.Combine(card, "device", "mem_info_vram_total")
                 rows.Add(New ManagementObject(New Dictionary(Of String, Object) From {
                     {"Name", If(driver, "")},
-                    {"AdapterRAM", If(File.Exists(vram), CLng(File.ReadAllText(vram).Trim()), 0L)}}))
+                    {"AdapterRAM", If(File.Exists(vram), CObj(CLng(File.ReadAllText(vram).Trim())), Nothing)}}))
             Next
             Return rows
         End Function
