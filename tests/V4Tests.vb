@@ -37,6 +37,11 @@ Public Class V4Tests
             Assert.True(app.Visible("Button3"))
             Assert.False(app.Visible("Button5"))
         End Using
+        ' Benchmark 2 is offered from the start: run alone, its score is the total.
+        Using app = Start()
+            Assert.Equal("Benchmark 2 completed!", app.RunBenchmark("Button5"))
+            Assert.Equal(app.Text("TextBox8"), app.Text("TextBox13"))
+        End Using
     End Sub
 
     ' Needs the scoreboard stand-in running on the port of the program's setting (tests/run.sh starts it).
