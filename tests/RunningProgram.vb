@@ -15,6 +15,8 @@ Public Class RunningProgram
     Public Sub New(ByVal program As Assembly)
         thread = New Thread(Sub() program.EntryPoint.Invoke(Nothing, New Object() {New String() {}}))
         thread.SetApartmentState(ApartmentState.STA)
+        ' A program whose window failed to close must not keep the test runner from exiting.
+        thread.IsBackground = True
         thread.Start()
         MainForm = WaitFor(Function() OpenForm("Form1"))
         WaitFor(Function() OnUi(Function() MainForm.Visible))
