@@ -96,7 +96,7 @@ Partial Public Class Form1
         ' reading it is not counted.
         MessageBox.Show("Benchmarking will begin once you press OK. Please note that it may take several minutes to complete the benchmark depending on the speed of your CPU. The application may become unresponsive for a period of time during benchmarking; please leave the benchmark running.", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Dim time_start, time_end As Date
-        Dim Value1, Value2, Value3, Value4, Value5, Value6, NumberInMemory, SmilesBench As Long
+        Dim Value1, Value2, Value6, NumberInMemory, SmilesBench As Long
         Dim DoubleOps As Double
         Dim DoubleValue As Double
         time_start = Now
@@ -142,13 +142,10 @@ Partial Public Class Form1
         Value2 = time_end.Ticks - time_start.Ticks
         TextBox11.Text = Value2 / 10000000
         TextBox11.Parent.Refresh()
-        Value3 = (Value1 + Value2) / 2
-        Value4 = Value1
-        Value5 = Value2
         ' Each term is 1e11 divided by a time in ticks. For example, 20,000,000 and 50,000,000
         ' ticks give 5000 + 2000 = 7000. A zero time gives Infinity, and storing that in a Long
         ' throws an OverflowException.
-        SmilesBench = (100000000000 / Value4 + 100000000000 / Value5)
+        SmilesBench = (100000000000 / Value1 + 100000000000 / Value2)
         ' The displayed score is five times the sum, for example 7000 × 5 = 35000.
         TextBox8.Text = SmilesBench + SmilesBench + SmilesBench + SmilesBench + SmilesBench
         Label16.Text = "Benchmark 2 complete."

@@ -94,7 +94,7 @@ Partial Public Class Form1
         ElseIf InfoType = InfoTypes.AmountOfMemory Then
             ' TotalPhysicalMemory is in bytes, and dividing by 1024 twice gives MB. For example,
             ' 8,589,934,592 bytes becomes 8192 MB. The result is rounded to two decimals.
-            strResult = Math.Round(System.Convert.ToDouble(Val(ComputerInfo.TotalPhysicalMemory)) / 1024 / 1024, 2) & " MB"
+            strResult = Math.Round(Val(ComputerInfo.TotalPhysicalMemory) / 1024 / 1024, 2) & " MB"
         ElseIf InfoType = InfoTypes.VideocardName Then
             Dim queryCollection As ManagementObjectCollection = searcher.Get()
             Dim mo As ManagementObject
@@ -113,7 +113,7 @@ Partial Public Class Form1
             Next
             ' AdapterRAM is also in bytes and is converted the same way, so 4,294,967,296 bytes
             ' gives "4096 MB". Only the value from the last controller in the loop above is used.
-            strResult = Math.Round(System.Convert.ToDouble(Val(VideoCardMem)) / 1024 / 1024, 2) & " MB"
+            strResult = Math.Round(Val(VideoCardMem) / 1024 / 1024, 2) & " MB"
         End If
 
         Return strResult

@@ -29,9 +29,6 @@ Partial Public Class Form1
         Dim Interval5 As Long
         Dim Stoptime2 As Date
         Dim Starttime3 As Date
-        Dim Interval7 As Long
-        Dim Interval8 As Long
-        Dim Interval9 As Long
         Dim Stoptime3 As Date
 
         ' Constructing a Thread does not run its method; only the threads started in the branches
@@ -1665,18 +1662,14 @@ Partial Public Class Form1
         ' Interval5 covers only the third loop, from Starttime3 to Stoptime3, in ticks.
         Interval5 = Stoptime3.Ticks - Starttime3.Ticks
         TextBox4.Text = Interval5 / 10000000.0#
-        Dim Result1 As Long = (Interval1 + Interval5) / 2
-        Interval7 = Interval5
-        Interval8 = Interval1
-        Interval9 = Interval2
         ' The score adds three rates, each a fixed constant divided by a time in ticks, so faster
-        ' runs score higher. Interval7 is the third loop, Interval8 is the thirteen blocks and
-        ' Interval9 is the rounding loop. For example, 50,000,000 ticks (5 s) gives 2000,
+        ' runs score higher. Interval5 is the third loop, Interval1 is the thirteen blocks and
+        ' Interval2 is the rounding loop. For example, 50,000,000 ticks (5 s) gives 2000,
         ' 250,000,000 ticks (25 s) gives 200 and 100,000,000 ticks (10 s) gives 500, for 2700. The
         ' third loop counts double because its constant is twice the other two. Assigning to Long
         ' rounds the Double sum. A zero interval makes a quotient infinite, and the conversion to
         ' Long then throws OverflowException.
-        Dim Result4 As Long = (100000000000.0# / Interval7) + (50000000000.0# / Interval8) + (50000000000.0# / Interval9)
+        Dim Result4 As Long = (100000000000.0# / Interval5) + (50000000000.0# / Interval1) + (50000000000.0# / Interval2)
         ' The per-thread score is multiplied by Interval4; for example, 2700 × 8 =
         ' 21600. The product is shown through implicit conversion to text.
         TextBox6.Text = (Result4 * Interval4)

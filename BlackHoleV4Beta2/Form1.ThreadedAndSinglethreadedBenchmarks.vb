@@ -208,22 +208,15 @@ Partial Public Class Form1
         TextBox11.Text = (TestHalf3timeResult / 10000000)
         TextBox11.Parent.Refresh()
 
-        Dim avg As Int64
-        avg = ((TestHalf1timeResult + TestHalf3timeResult) / 2)
-
-
-        Dim s1, s2, s3 As Int64
         Dim s As Int64
 
-        s1 = TestHalf1timeResult
-        s2 = TestHalf3timeResult
-        s3 = TestHalf2timeResult
         ' Each term divides a fixed constant by a measured time in ticks, so a faster run gives a
-        ' higher score. s1 is the first timed part, s2 the third and s3 the second. For example,
+        ' higher score. TestHalf1timeResult is the first timed part, TestHalf2timeResult the second
+        ' and TestHalf3timeResult the third. For example,
         ' 550,000,000, 1,000,000,000 and 450,000,000 ticks each give 100, so s is 300 and TextBox8
         ' shows 1200. The result of / is a Double that is rounded when stored in the Int64. A zero
         ' tick count gives Infinity, and converting that to Int64 throws an OverflowException.
-        s = ((55000000000 / s1) + (100000000000 / s2) + (45000000000 / s3))
+        s = ((55000000000 / TestHalf1timeResult) + (100000000000 / TestHalf3timeResult) + (45000000000 / TestHalf2timeResult))
         ' The text box shows four times s.
         TextBox8.Text = (s + s + s + s)
 
@@ -839,8 +832,6 @@ Partial Public Class Form1
         Thread2.Abort()
         thread3.Abort()
 
-        Dim temp3 As Int64
-        Dim temp4 As Int64
         Dim MultiThreadedImudation As Int64
 
         ' The multiplier is the processor count, capped at 4 to match the most threads that are
@@ -853,22 +844,16 @@ Partial Public Class Form1
             MultiThreadedImudation = 4
         End If
 
-        Dim results2 As Int64
         ' Now we have the time
         TestHalf2timeResult = (TestHalf2time.Ticks - TestHalf1time.Ticks)
 
         TextBox10.Text = (TestHalf2timeResult / 10000000)
 
-
-        results2 = ((TestHalf1timeResult + TestHalf2timeResult) / 2)
-        temp3 = TestHalf2timeResult
-        temp4 = TestHalf1timeResult
-
         Dim results6 As Int64 ' The answer
         ' For example, if both halves take 200,000,000 ticks (20 seconds), each term is 500 and
         ' results6 is 1000. With four or more processors TextBox14 then shows 4000. A zero time
         ' throws an OverflowException when the infinite Double is stored in the Int64.
-        results6 = ((100000000000 / temp3) + (100000000000 / temp4))
+        results6 = ((100000000000 / TestHalf2timeResult) + (100000000000 / TestHalf1timeResult))
         TextBox14.Text = (results6 * MultiThreadedImudation)
         Label16.Text = ("Benchmark 2 complete.")
         ' Button5 appears only after this run has filled TextBox14, which that handler reads.

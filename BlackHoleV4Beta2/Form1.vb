@@ -88,7 +88,7 @@ Partial Public Class Form1
         ElseIf InfoType = InfoTypes.AmountOfMemory Then
             ' TotalPhysicalMemory is in bytes, and dividing by 1024 twice gives MB, so 8589934592
             ' bytes shows as "8192 MB".
-            Return Round(Convert.ToDouble(Microsoft.VisualBasic.Val(OS.TotalPhysicalMemory)) / 1024 / 1024, 2) & " MB"
+            Return Round(Microsoft.VisualBasic.Val(OS.TotalPhysicalMemory) / 1024 / 1024, 2) & " MB"
         ElseIf InfoType = InfoTypes.VideocardName Then
             ' With several video controllers, only the last one's name is returned.
             For Each MYOBJECT2 In WMI.Get
@@ -104,7 +104,7 @@ Partial Public Class Form1
             Next
             ' AdapterRAM is in bytes, so 2147483648 becomes "2048 MB". Val reads only the leading
             ' digits of the string.
-            Return Round(Convert.ToDouble(Microsoft.VisualBasic.Val(VID)) / 1024 / 1024, 2) & " MB"
+            Return Round(Microsoft.VisualBasic.Val(VID) / 1024 / 1024, 2) & " MB"
         End If
     End Function
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
