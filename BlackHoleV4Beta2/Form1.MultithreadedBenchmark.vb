@@ -25,8 +25,8 @@ Partial Public Class Form1
         Dim Interval2 As Long
         Dim Stoptime1 As Date
         Dim Starttime2 As Date
-        Dim Interval4 As Long
-        Dim Interval5 As Long
+        Dim MultiThreadedMultiplier As Long
+        Dim Interval3 As Long
         Dim Stoptime2 As Date
         Dim Starttime3 As Date
         Dim Stoptime3 As Date
@@ -937,10 +937,10 @@ Partial Public Class Form1
         Next
 
         ' Stoptime3 is taken before any worker thread is aborted, so the time spent aborting is
-        ' not counted in Interval5, even though Interval5 is computed further down.
+        ' not counted in Interval3, even though Interval3 is computed further down.
         Stoptime3 = Now
         If Environment.ProcessorCount = 1 Then
-            Interval4 = 1
+            MultiThreadedMultiplier = 1
 
         End If
 
@@ -948,14 +948,14 @@ Partial Public Class Form1
         ' threads that the matching start branch above started.
         If Environment.ProcessorCount = 2 Then
             Thread1.Abort()
-            Interval4 = 2
+            MultiThreadedMultiplier = 2
 
         End If
 
         If Environment.ProcessorCount = 3 Then
             Thread1.Abort()
             Thread2.Abort()
-            Interval4 = 3
+            MultiThreadedMultiplier = 3
 
         End If
 
@@ -963,7 +963,7 @@ Partial Public Class Form1
             Thread1.Abort()
             Thread2.Abort()
             Thread3.Abort()
-            Interval4 = 4
+            MultiThreadedMultiplier = 4
 
         End If
 
@@ -972,7 +972,7 @@ Partial Public Class Form1
             Thread2.Abort()
             Thread3.Abort()
             Thread4.Abort()
-            Interval4 = 5
+            MultiThreadedMultiplier = 5
 
         End If
 
@@ -982,7 +982,7 @@ Partial Public Class Form1
             Thread3.Abort()
             Thread4.Abort()
             Thread5.Abort()
-            Interval4 = 6
+            MultiThreadedMultiplier = 6
 
         End If
 
@@ -993,7 +993,7 @@ Partial Public Class Form1
             Thread4.Abort()
             Thread5.Abort()
             Thread6.Abort()
-            Interval4 = 7
+            MultiThreadedMultiplier = 7
 
         End If
 
@@ -1016,7 +1016,7 @@ Partial Public Class Form1
             Thread6.Abort()
             Thread7.Abort()
             Thread8.Abort()
-            Interval4 = 9
+            MultiThreadedMultiplier = 9
 
         End If
 
@@ -1030,7 +1030,7 @@ Partial Public Class Form1
             Thread7.Abort()
             Thread8.Abort()
             Thread9.Abort()
-            Interval4 = 10
+            MultiThreadedMultiplier = 10
 
         End If
 
@@ -1045,7 +1045,7 @@ Partial Public Class Form1
             Thread8.Abort()
             Thread9.Abort()
             Thread10.Abort()
-            Interval4 = 11
+            MultiThreadedMultiplier = 11
 
         End If
 
@@ -1061,7 +1061,7 @@ Partial Public Class Form1
             Thread9.Abort()
             Thread10.Abort()
             Thread11.Abort()
-            Interval4 = 12
+            MultiThreadedMultiplier = 12
 
         End If
 
@@ -1078,7 +1078,7 @@ Partial Public Class Form1
             Thread10.Abort()
             Thread11.Abort()
             Thread12.Abort()
-            Interval4 = 13
+            MultiThreadedMultiplier = 13
 
         End If
 
@@ -1096,7 +1096,7 @@ Partial Public Class Form1
             Thread11.Abort()
             Thread12.Abort()
             Thread13.Abort()
-            Interval4 = 14
+            MultiThreadedMultiplier = 14
 
         End If
 
@@ -1115,7 +1115,7 @@ Partial Public Class Form1
             Thread12.Abort()
             Thread13.Abort()
             Thread14.Abort()
-            Interval4 = 15
+            MultiThreadedMultiplier = 15
 
         End If
 
@@ -1135,7 +1135,7 @@ Partial Public Class Form1
             Thread13.Abort()
             Thread14.Abort()
             Thread15.Abort()
-            Interval4 = 16
+            MultiThreadedMultiplier = 16
 
         End If
 
@@ -1655,24 +1655,24 @@ Partial Public Class Form1
 
         ' This overwrites whatever the branches above assigned, so the score multiplier is the
         ' logical processor count, or 1 above 34 processors, where no worker started.
-        Interval4 = Environment.ProcessorCount
+        MultiThreadedMultiplier = Environment.ProcessorCount
         If Environment.ProcessorCount > 34 Then
-            Interval4 = 1
+            MultiThreadedMultiplier = 1
         End If
-        ' Interval5 covers only the third loop, from Starttime3 to Stoptime3, in ticks.
-        Interval5 = Stoptime3.Ticks - Starttime3.Ticks
-        TextBox4.Text = Interval5 / 10000000.0#
+        ' Interval3 covers only the third loop, from Starttime3 to Stoptime3, in ticks.
+        Interval3 = Stoptime3.Ticks - Starttime3.Ticks
+        TextBox4.Text = Interval3 / 10000000.0#
         ' The score adds three rates, each a fixed constant divided by a time in ticks, so faster
-        ' runs score higher. Interval5 is the third loop, Interval1 is the thirteen blocks and
+        ' runs score higher. Interval3 is the third loop, Interval1 is the thirteen blocks and
         ' Interval2 is the rounding loop. For example, 50,000,000 ticks (5 s) gives 2000,
         ' 250,000,000 ticks (25 s) gives 200 and 100,000,000 ticks (10 s) gives 500, for 2700. The
         ' third loop counts double because its constant is twice the other two. Assigning to Long
         ' rounds the Double sum. A zero interval makes a quotient infinite, and the conversion to
         ' Long then throws OverflowException.
-        Dim Result4 As Long = (100000000000.0# / Interval5) + (50000000000.0# / Interval1) + (50000000000.0# / Interval2)
-        ' The per-thread score is multiplied by Interval4; for example, 2700 × 8 =
+        Dim Result4 As Long = (100000000000.0# / Interval3) + (50000000000.0# / Interval1) + (50000000000.0# / Interval2)
+        ' The per-thread score is multiplied by MultiThreadedMultiplier; for example, 2700 × 8 =
         ' 21600. The product is shown through implicit conversion to text.
-        TextBox6.Text = (Result4 * Interval4)
+        TextBox6.Text = (Result4 * MultiThreadedMultiplier)
         ' This runs for every processor count. With fewer than 16 processors some of these threads
         ' were never started. On .NET Framework, Abort on an unstarted thread does not throw; it
         ' only marks the thread to abort if it is ever started. Threads above Thread15 are stopped

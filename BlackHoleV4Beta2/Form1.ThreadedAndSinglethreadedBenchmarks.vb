@@ -228,15 +228,15 @@ Partial Public Class Form1
 
         ' These text values are converted to Int64. Empty or non-numeric text throws an
         ' InvalidCastException.
-        Dim Test3 As Int64 = TextBox6.Text
-        Dim SLOWFPS As Int64 = TextBox8.Text
+        Dim Benchmark1Score As Int64 = TextBox6.Text
+        Dim Benchmark3Score As Int64 = TextBox8.Text
         ' TextBox14 is filled at the end of the multithreaded run, which also shows Button5, so
         ' that run normally comes first.
-        Dim TextBox14FPST As Int64 = TextBox14.Text
+        Dim Benchmark2Score As Int64 = TextBox14.Text
 
 
         'We take the totals above and add them all together
-        TextBox13.Text = (Test3 + SLOWFPS + TextBox14FPST)
+        TextBox13.Text = (Benchmark1Score + Benchmark3Score + Benchmark2Score)
 
         Label8.Hide()
         TextBox5.Text = TextBox6.Text ' This copies the value in Textbox 6 to textbox 5
@@ -396,11 +396,11 @@ Partial Public Class Form1
 
         'Thread 1
         Dim Thread2 = New Threading.Thread(AddressOf Fux62)
-        Dim thread3 = New Threading.Thread(AddressOf Fux63)
+        Dim Thread3 = New Threading.Thread(AddressOf Fux63)
 
 
         'one
-        Dim ThreadClassThread4 As New System.Threading.Thread(AddressOf Fux64)
+        Dim Thread4 As New System.Threading.Thread(AddressOf Fux64)
 
 
         ' The helper threads are started only after this dialog is closed, so they do not run
@@ -416,148 +416,148 @@ Partial Public Class Form1
         ' threads are busy, which matches the cap of 4 at the multiplier below.
         If System.Environment.ProcessorCount = 2 Then ' 2 Processors
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 3
-            ThreadClassThread4.Start()
+            Thread4.Start()
         End If
 
         If System.Environment.ProcessorCount = 3 Then ' 3 Processors
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 7
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
         End If
 
         If System.Environment.ProcessorCount = 4 Then '4 Processors
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 15
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
 
         End If
 
         If System.Environment.ProcessorCount = 5 Then '5 Processors
 
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 15
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
 
         If System.Environment.ProcessorCount = 6 Then '6 Processors
 
             ' Mask 23 is binary 10111, which allows processors 0, 1, 2 and 4.
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 23
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 7 Then '7 Processors
 
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 15
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
 
         If System.Environment.ProcessorCount = 8 Then
             'CPU Information
 
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
 
         End If
         If System.Environment.ProcessorCount = 9 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 10 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 11 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
 
         If System.Environment.ProcessorCount = 12 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 13 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 14 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 15 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 16 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 17 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 18 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 19 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 20 Then
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
 
 
         If System.Environment.ProcessorCount = 21 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
 
 
@@ -565,95 +565,95 @@ Partial Public Class Form1
         If System.Environment.ProcessorCount = 22 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 23 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 24 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 25 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
 
         If System.Environment.ProcessorCount = 26 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 27 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 28 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 29 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 30 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 31 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 32 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
 
         If System.Environment.ProcessorCount = 33 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         If System.Environment.ProcessorCount = 34 Then
             'CPU Information
             System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = 85
-            ThreadClassThread4.Start()
+            Thread4.Start()
             Thread2.Start()
-            thread3.Start()
+            Thread3.Start()
         End If
         ' With more than 34 logical processors no branch above matches. No helper thread starts
         ' and the affinity is left as it was.
@@ -828,20 +828,20 @@ Partial Public Class Form1
 
         ' The helper threads are stopped only after both timed halves, so they run during the
         ' whole measurement.
-        ThreadClassThread4.Abort()
+        Thread4.Abort()
         Thread2.Abort()
-        thread3.Abort()
+        Thread3.Abort()
 
-        Dim MultiThreadedImudation As Int64
+        Dim MultiThreadedMultiplier As Int64
 
         ' The multiplier is the processor count, capped at 4 to match the most threads that are
         ' busy at once. Above 34 processors no helper started, so only this thread counts.
         If System.Environment.ProcessorCount < 4 Then
-            MultiThreadedImudation = System.Environment.ProcessorCount
+            MultiThreadedMultiplier = System.Environment.ProcessorCount
         ElseIf System.Environment.ProcessorCount > 34 Then
-            MultiThreadedImudation = 1
+            MultiThreadedMultiplier = 1
         Else
-            MultiThreadedImudation = 4
+            MultiThreadedMultiplier = 4
         End If
 
         ' Now we have the time
@@ -854,7 +854,7 @@ Partial Public Class Form1
         ' results6 is 1000. With four or more processors TextBox14 then shows 4000. A zero time
         ' throws an OverflowException when the infinite Double is stored in the Int64.
         results6 = ((100000000000 / TestHalf2timeResult) + (100000000000 / TestHalf1timeResult))
-        TextBox14.Text = (results6 * MultiThreadedImudation)
+        TextBox14.Text = (results6 * MultiThreadedMultiplier)
         Label16.Text = ("Benchmark 2 complete.")
         ' Button5 appears only after this run has filled TextBox14, which that handler reads.
         ' Button4 is hidden, so this test runs once.
