@@ -37,7 +37,7 @@ Partial Public Class Form1
                 Next
             Next
             halves(half) = Now.Ticks - start.Ticks
-            shownIn(half).Text = halves(half) / 10000000
+            shownIn(half).Text = halves(half) / TimeSpan.TicksPerSecond
             shownIn(half).Parent.Refresh()
         Next
         For Each helper In helpers
@@ -121,7 +121,7 @@ Partial Public Class Form1
         ' Date ticks are 100 ns, so dividing by 10,000,000 gives seconds. For example, 25,000,000
         ' ticks shows as 2.5.
         Value1 = time_end.Ticks - time_start.Ticks
-        TextBox7.Text = Value1 / 10000000
+        TextBox7.Text = Value1 / TimeSpan.TicksPerSecond
         ' Repainting here makes the first time visible while the second set of loops still blocks
         ' the UI thread.
         TextBox7.Parent.Refresh()
@@ -140,7 +140,7 @@ Partial Public Class Form1
         Next
         time_end = Now
         Value2 = time_end.Ticks - time_start.Ticks
-        TextBox11.Text = Value2 / 10000000
+        TextBox11.Text = Value2 / TimeSpan.TicksPerSecond
         TextBox11.Parent.Refresh()
         ' Each term is 1e11 divided by a time in ticks. For example, 20,000,000 and 50,000,000
         ' ticks give 5000 + 2000 = 7000. A zero time gives Infinity, and storing that in a Long

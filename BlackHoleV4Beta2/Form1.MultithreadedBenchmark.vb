@@ -900,7 +900,7 @@ Partial Public Class Form1
         ' ticks displays as 25. The Double quotient is turned into text by implicit conversion
         ' when assigned to Text.
         Interval1 = Stoptime1.Ticks - Starttime1.Ticks
-        TextBox3.Text = Interval1 / 10000000.0#
+        TextBox3.Text = Interval1 / TimeSpan.TicksPerSecond
         ' The UI thread is busy in these loops and pumps no messages, so the parent is repainted
         ' explicitly to show this result now. The repaint happens after Stoptime1 and before
         ' Starttime2, so its cost falls outside both timings.
@@ -921,7 +921,7 @@ Partial Public Class Form1
 
         Stoptime2 = Now
         Interval2 = Stoptime2.Ticks - Starttime2.Ticks
-        TextBox2.Text = Interval2 / 10000000.0#
+        TextBox2.Text = Interval2 / TimeSpan.TicksPerSecond
         TextBox2.Parent.Refresh()
         Starttime3 = Now
 
@@ -1661,7 +1661,7 @@ Partial Public Class Form1
         End If
         ' Interval3 covers only the third loop, from Starttime3 to Stoptime3, in ticks.
         Interval3 = Stoptime3.Ticks - Starttime3.Ticks
-        TextBox4.Text = Interval3 / 10000000.0#
+        TextBox4.Text = Interval3 / TimeSpan.TicksPerSecond
         ' The score adds three rates, each a fixed constant divided by a time in ticks, so faster
         ' runs score higher. Interval3 is the third loop, Interval1 is the thirteen blocks and
         ' Interval2 is the rounding loop. For example, 50,000,000 ticks (5 s) gives 2000,

@@ -150,7 +150,7 @@ Partial Public Class Form1
         ' Ticks are 100-nanosecond units, so dividing by 10,000,000 gives seconds. For example,
         ' 45,000,000 ticks show as 4.5.
         TestHalf1timeResult = (end3.Ticks - start3.Ticks)
-        TextBox7.Text = (TestHalf1timeResult / 10000000)
+        TextBox7.Text = (TestHalf1timeResult / TimeSpan.TicksPerSecond)
         ' The loops block the UI thread, so the form is repainted here so the result appears
         ' before the next part starts.
         TextBox7.Parent.Refresh()
@@ -177,7 +177,7 @@ Partial Public Class Form1
         Next
         Dim end4 As System.DateTime = Now
         TestHalf2timeResult = (end4.Ticks - start.Ticks)
-        TextBox1.Text = (TestHalf2timeResult / 10000000)
+        TextBox1.Text = (TestHalf2timeResult / TimeSpan.TicksPerSecond)
         TextBox1.Parent.Refresh()
 
         'two
@@ -205,7 +205,7 @@ Partial Public Class Form1
         Next
         Dim endFP As System.DateTime = Now
         TestHalf3timeResult = (endFP.Ticks - startFP.Ticks)
-        TextBox11.Text = (TestHalf3timeResult / 10000000)
+        TextBox11.Text = (TestHalf3timeResult / TimeSpan.TicksPerSecond)
         TextBox11.Parent.Refresh()
 
         Dim s As Int64
@@ -749,7 +749,7 @@ Partial Public Class Form1
 
         Dim TestHalf1timeResult As Int64 = (TestHalf2time.Ticks - TestHalf1time.Ticks)
         ' TextBox12 holds the first half and TextBox10 the second half.
-        TextBox12.Text = (TestHalf1timeResult / 10000000)
+        TextBox12.Text = (TestHalf1timeResult / TimeSpan.TicksPerSecond)
         TextBox12.Parent.Refresh()
 
         Dim TestHalf2timeResult As Int64
@@ -823,7 +823,7 @@ Partial Public Class Form1
         TestHalf2time = Now
 
         TestHalf2timeResult = (TestHalf2time.Ticks - TestHalf1time.Ticks)
-        TextBox10.Text = (TestHalf2timeResult / 10000000)
+        TextBox10.Text = (TestHalf2timeResult / TimeSpan.TicksPerSecond)
         TextBox10.Parent.Refresh()
 
         ' The helper threads are stopped only after both timed halves, so they run during the
@@ -847,7 +847,7 @@ Partial Public Class Form1
         ' Now we have the time
         TestHalf2timeResult = (TestHalf2time.Ticks - TestHalf1time.Ticks)
 
-        TextBox10.Text = (TestHalf2timeResult / 10000000)
+        TextBox10.Text = (TestHalf2timeResult / TimeSpan.TicksPerSecond)
 
         Dim results6 As Int64 ' The answer
         ' For example, if both halves take 200,000,000 ticks (20 seconds), each term is 500 and

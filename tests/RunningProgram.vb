@@ -74,7 +74,7 @@ Public Class RunningProgram
 
     ' A time the program shows in seconds, back in the 100 ns ticks it was measured in.
     Public Function Ticks(ByVal name As String) As Long
-        Return CLng(Math.Round(CDbl(Text(name)) * 10000000))
+        Return CLng(Math.Round(CDbl(Text(name)) * TimeSpan.TicksPerSecond))
     End Function
 
     Public Shared Function WaitFor(Of T)(ByVal probe As Func(Of T), Optional ByVal seconds As Integer = 30) As T
