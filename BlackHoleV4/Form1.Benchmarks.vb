@@ -96,7 +96,7 @@ Partial Public Class Form1
         ' reading it is not counted.
         MessageBox.Show("Benchmarking will begin once you press OK. Please note that it may take several minutes to complete the benchmark depending on the speed of your CPU. The application may become unresponsive for a period of time during benchmarking; please leave the benchmark running.", "Smiles App", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Dim time_start, time_end As Date
-        Dim Value1, Value2, Value6, NumberInMemory, SmilesBench As Long
+        Dim Value1, Value2, Benchmark1Score, Benchmark2Score, SmilesBench As Long
         Dim DoubleOps As Double
         Dim DoubleValue As Double
         time_start = Now
@@ -151,10 +151,10 @@ Partial Public Class Form1
         Label16.Text = "Benchmark 2 complete."
         Button5.Hide()
         ' TextBox6 stays empty until Benchmark 1 has run; Val reads that as 0.
-        Value6 = Val(TextBox6.Text)
-        NumberInMemory = TextBox8.Text
+        Benchmark1Score = Val(TextBox6.Text)
+        Benchmark2Score = TextBox8.Text
         ' The total is the earlier result plus this run's score.
-        TextBox13.Text = Value6 + NumberInMemory
+        TextBox13.Text = Benchmark1Score + Benchmark2Score
         Button3.Show()
         Label8.Hide()
         TextBox5.Text = TextBox6.Text()
